@@ -7,7 +7,7 @@ Module modMain
 
 #Region "Decls"
 
-    Public Const UriBase As String = "https://www.obvozasoftware.de/"
+    Public UriBase As String = "https://www.obvozasoftware.de/"
     Public Const UriBaseFTP As String = "https://www.obvozasoftware.de/downloads/"
 
     Public Const AnzDowFehErlaubt As Integer = 2
@@ -53,6 +53,18 @@ Module modMain
 
 #Region "Functions"
 
+    Public Sub Main()
+        ReadParameter()
+        Dim Intro As New frmIntro
+        Intro.Show()
+        Application.DoEvents()
+        Dim IniOK As Boolean = WWSini_prüfen()
+        If IniOK Then ProgrammeLoad()
+        Intro.Close()
+        If Not IniOK Then Exit Sub
+        If Login() Then DBErweitern()
+    End Sub
+
     'Parameter abrufen
     Public Sub ReadParameter()
         Try
@@ -82,6 +94,8 @@ Module modMain
                             End If
                         Next
                     End If
+                ElseIf args(i).ToUpper().Trim().StartsWith("/URIBASE=") Or args(i).ToUpper().Trim().StartsWith("-URIBASE=") Then
+                    UriBase = args(i).Substring(args(i).IndexOf("=") + 1)
                 ElseIf args(i).ToUpper().Trim() = "/AUTO" Or args(i).ToUpper().Trim() = "-AUTO" Then
                     AutoRun = True
                 ElseIf args(i).ToUpper().Trim() = "/DEBUG" Or args(i).ToUpper().Trim() = "-DEBUG" Then
