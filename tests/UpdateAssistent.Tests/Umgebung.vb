@@ -79,6 +79,8 @@ Public MustInherit Class ProgrammTest
         Setze("HatWartungsvertrag", False)
         Database_Connection = ""
         AutoRun = False
+        LoginUser = ""
+        LoginPW = ""
         UriBase = Umgebung.Stellvertreter
         SelectedProgrammIDs.Clear()
         Programme.Clear()
@@ -99,7 +101,8 @@ End Class
 ''' <summary>
 ''' Answers the windows that open while it lives, as a user would: a message box is closed and
 ''' "caption: text" kept in Meldungen; any other modal dialog is named in Fenster and handed to
-''' Antwort (by default closed), once each timer tick while it stays open.
+''' Antwort (by default closed), once each timer tick while it stays open; a failure in Antwort
+''' closes the dialog and is thrown by Dispose.
 ''' </summary>
 Public Class Dialoge
     Implements IDisposable
@@ -107,6 +110,7 @@ Public Class Dialoge
     Public ReadOnly Meldungen As New List(Of String)
     Public ReadOnly Fenster As New List(Of String)
     Private ReadOnly Antwort As Action(Of Form)
+    Private Fehler As Exception
     Private WithEvents Uhr As New Timer With {.Interval = 300}
 
     Public Sub New(Optional ByVal Antwort As Action(Of Form) = Nothing)
@@ -123,11 +127,20 @@ Public Class Dialoge
             f.Close()
         Else
             If Not Fenster.Contains(f.Name) Then Fenster.Add(f.Name)
-            Antwort(f)
+            ' Run after this tick, so that the timer goes on closing the message boxes the answer opens.
+            f.BeginInvoke(Sub()
+                              Try
+                                  Antwort(f)
+                              Catch ex As Exception
+                                  Fehler = ex
+                                  f.Close()
+                              End Try
+                          End Sub)
         End If
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Uhr.Dispose()
+        If Fehler IsNot Nothing Then Throw New Exception("Antwort auf einen Dialog schlug fehl", Fehler)
     End Sub
 End Class
