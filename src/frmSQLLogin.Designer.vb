@@ -113,6 +113,8 @@ Partial Class frmSQLLogin
         Me.Controls.Add(Me.Label2)
         Me.Controls.Add(Me.Label1)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.MaximumSize = New System.Drawing.Size(441, 217)
+        Me.MinimumSize = New System.Drawing.Size(441, 217)
         Me.Name = "frmSQLLogin"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = "SQL-Anmeldung"
