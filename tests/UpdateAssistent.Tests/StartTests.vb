@@ -4,9 +4,10 @@ Public Class StartTests
     ' Starts a program from this assembly's folder, as a user starts it, and answers its output.
     Private Shared Function Starte(ByVal Programm As String, ByVal Schalter As String) As String
         Using p As Process = Process.Start(New ProcessStartInfo(Path.Combine(Umgebung.Hier, Programm), Schalter) With {.UseShellExecute = False, .RedirectStandardOutput = True, .WorkingDirectory = Umgebung.Hier})
-            Dim Ausgabe As String = p.StandardOutput.ReadToEnd()
-            Assert.True(p.WaitForExit(60000))
-            Return Ausgabe.Trim()
+            ' A program that waits on a dialog is stopped, and the test fails.
+            If Not p.WaitForExit(60000) Then p.Kill()
+            Assert.Equal(0, p.ExitCode)
+            Return p.StandardOutput.ReadToEnd().Trim()
         End Using
     End Function
 
