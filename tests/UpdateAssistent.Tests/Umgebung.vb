@@ -10,13 +10,14 @@ Imports System.Reflection
 Public Class Umgebung
     Implements ICollectionFixture(Of Umgebung), IDisposable
 
-    Public Const Stellvertreter As String = "http://127.0.0.1:8766/"
+    Private Const Port As String = "8766"
+    Public Const Stellvertreter As String = "http://127.0.0.1:" & Port & "/"
     Public Shared ReadOnly Hier As String = AppDomain.CurrentDomain.BaseDirectory
     Public Shared ReadOnly Anfragen As New List(Of String)
     Private ReadOnly Server As Process
 
     Public Sub New()
-        Server = Process.Start(New ProcessStartInfo(Path.Combine(Hier, "UpdateServer.exe"), "8766 """ & Path.Combine(Hier, "stubs", "katalog.json") & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Server = Process.Start(New ProcessStartInfo(Path.Combine(Hier, "UpdateServer.exe"), Port & " """ & Path.Combine(Hier, "stubs", "katalog.json") & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
         AddHandler Server.OutputDataReceived, Sub(s, e)
                                                   SyncLock Anfragen
                                                       If e.Data IsNot Nothing Then Anfragen.Add(e.Data.Split(" "c)(0))
