@@ -417,6 +417,7 @@ Module modMain
             Else
                 MessageBox.Show("Die gewünschten Daten konnten nicht abgefragt werden, bitte versuchen Sie es später erneut." &
                                 vbNewLine & "Meldung des Servers: " & response.StatusDescription, "Abfrage nicht Möglich!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                response.Close()
             End If
 
             'Rückgabe
