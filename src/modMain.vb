@@ -42,7 +42,7 @@ Module modMain
 
     'ODBC Driver
     <DllImport("ODBCCP32.DLL", CharSet:=CharSet.Ansi, SetLastError:=True, ExactSpelling:=True)>
-    Private Function SQLConfigDataSource(ByVal hwndParent As Integer, ByVal ByValfRequest As Integer, <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpszDriver As String, <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpszAttributes As String) As Integer
+    Private Function SQLConfigDataSource(ByVal hwndParent As Integer, ByVal fRequest As Integer, <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpszDriver As String, <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpszAttributes As String) As Integer
     End Function
 
     Private SQLVersion As Integer = 0
@@ -266,16 +266,16 @@ Module modMain
             Programme.Add(TempProg)
 
             'Add WWS + FS + HP
-            For Each ProgCustomer As clAPIProgramm In APIGetWWS_FS_HP()
-                If SelectedProgrammIDs.Count = 0 OrElse SelectedProgrammIDs.Contains(ProgCustomer.id) Then
-                    Programme.Add(ProgCustomer)
+            For Each ProgBasis As clAPIProgramm In APIGetWWS_FS_HP()
+                If SelectedProgrammIDs.Count = 0 OrElse SelectedProgrammIDs.Contains(ProgBasis.id) Then
+                    Programme.Add(ProgBasis)
                 End If
             Next
 
             'Add Plugins
-            For Each ProgStueck As clAPIProgramm In APIGetAllPlugins()
-                If SelectedProgrammIDs.Count = 0 OrElse SelectedProgrammIDs.Contains(ProgStueck.id) Then
-                    Programme.Add(ProgStueck)
+            For Each ProgPlugin As clAPIProgramm In APIGetAllPlugins()
+                If SelectedProgrammIDs.Count = 0 OrElse SelectedProgrammIDs.Contains(ProgPlugin.id) Then
+                    Programme.Add(ProgPlugin)
                 End If
             Next
 
@@ -402,15 +402,15 @@ Module modMain
             ' Get response stream
             If response.StatusCode = HttpStatusCode.OK Then
                 ' Read response stream
-                Dim waitStream As Stream = response.GetResponseStream()
-                Dim readStream As New StreamReader(waitStream)
+                Dim responseStream As Stream = response.GetResponseStream()
+                Dim readStream As New StreamReader(responseStream)
 
                 ' Read string from response stream
                 Back = readStream.ReadToEnd()
 
                 'Stream Schließen
                 readStream.Close()
-                waitStream.Close()
+                responseStream.Close()
 
                 'Antwort schließen
                 response.Close()
@@ -709,7 +709,7 @@ Module modMain
     Public Function CreateUserDSN(ByVal Name As String, ByVal Server As String, ByVal Database As String, Optional Beschreibung As String = "") As Boolean
         Try
 
-            Dim dRiver As String = "SQL Server"
+            Dim Driver As String = "SQL Server"
             ' Each key=value pair ends with a null character, as SQLConfigDataSource expects for
             ' its attribute list.
             Dim sAttributes As String = "SERVER=" & Server & Chr(0)
@@ -718,7 +718,7 @@ Module modMain
             sAttributes = sAttributes & "DATABASE=" & Database & Chr(0)
 
             ' Request 1 adds a DSN for the "SQL Server" driver. A non-zero result means success.
-            If SQLConfigDataSource(0, 1, dRiver, sAttributes) <> 0 Then
+            If SQLConfigDataSource(0, 1, Driver, sAttributes) <> 0 Then
                 Return True
             Else
                 Return False
