@@ -254,15 +254,15 @@ Module modMain
             Programme.Clear()
 
             TempProg = New clProgramm
-            ' The database entry with id -1 is always added, even when /PID restricts the list.
-            TempProg.id = -1
+            ' The database entry is always added, even when /PID restricts the list.
+            TempProg.id = ProgrammIDs.Datenbank
             TempProg.bezeichnung = "Datenbank" & IIf(ODBC.Length > 0, " (" & ODBC & ")", "") & IIf(SQLVersion > 0, " (" & SQLServerVersionToString(SQLVersion) & ")", "")
             TempProg.kategorie = Programm_Kategorie.Basisprogramm
             TempProg.zusatzpfad = "DB"
             TempProg.dateiname = "WWS.mdb"
             TempProg.prioritaet = GetProgrammPrioritaet(TempProg.id)
             TempProg.beschreibunglang = "Wenn Sie ein Update durchführen, muss auch ein Datenbankupdate erfolgen, damit die benötigten bzw. fehlenden Tabellen und Spalten zur SQL-Datenbank hinzugefügt werden."
-            TempProg.VersionAPI.Released = New clAPIVersion With {.art = 1, .ftppfad = "Warenwirtschaft/Datenbank/mdb.zip"}
+            TempProg.VersionAPI.Released = New clAPIVersion With {.art = Version_Art.Veröffentlicht, .ftppfad = "Warenwirtschaft/Datenbank/mdb.zip"}
             Programme.Add(TempProg)
 
             'Add WWS + FS + HP
@@ -300,9 +300,9 @@ Module modMain
     Public Function GetProgrammPrioritaet(ProgrammID As Integer) As Integer
         ' The priorities sort the list: 2 comes first, then 1, then 0 for everything else.
         Select Case ProgrammID
-            Case -1, 1 '"Datenbank" oder "Datenbank Update"
+            Case ProgrammIDs.Datenbank, ProgrammIDs.WWS
                 Return 2
-            Case 57, 63 '"Warenwirtschaft Faktura/Umsatzsteuer-Nachschau DE", "Warenwirtschaft (FIBU + LOHN) Umsatzsteuer-Nachschau DE"
+            Case ProgrammIDs.Firmenstamm, ProgrammIDs.Hilfsprogramme
                 Return 2
             Case 58, 60, 76, 94 'Foxit Addon's
                 Return 1
@@ -608,8 +608,7 @@ Module modMain
             Return False
         Finally
             If AutoCloseConnection Then
-                ' State > 0 means any state other than Closed.
-                If con.State > 0 Then
+                If con.State <> ConnectionState.Closed Then
                     con.Close()
                 End If
             End If
