@@ -10,7 +10,7 @@ Public Class WwsIniTests
         Dim Zeilen As String() = File.ReadAllLines(Path.Combine(Prog, "wws.ini"))
         Assert.Equal({"[Database Source]", "Connect=SQL Server", "SQL_Server=127.0.0.1", "SQL_Database=wws", "DSN_WWS=WWS"}, Zeilen.Take(5))
         ProgrammeLoad()
-        Assert.Equal("Datenbank (WWS) (SQL Server 2019)", Programme.Single(Function(p) p.id = -1).bezeichnung)
+        Assert.Equal("Datenbank (WWS) (SQL Server 2019)", Programme.Single(Function(p) p.id = ProgrammIDs.Datenbank).bezeichnung)
     End Sub
 
     <Theory>
